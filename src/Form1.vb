@@ -27,9 +27,9 @@ Public Class Form1
                 .SelectedPath = La_Dateipfad.Text
             End If
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                La_Dateipfad.Text = .SelectedPath & "\"
+                La_Dateipfad.Text = .SelectedPath & IO.Path.DirectorySeparatorChar
                 ' The target follows the source only while ChBo_AuchZielordner is checked.
-                If ChBo_AuchZielordner.Checked = True Then La_Zielordner.Text = .SelectedPath & "\"
+                If ChBo_AuchZielordner.Checked = True Then La_Zielordner.Text = .SelectedPath & IO.Path.DirectorySeparatorChar
             End If
         End With
 
@@ -55,7 +55,7 @@ Public Class Form1
             For Each File As String In strPaths
                 s1 = IO.File.ReadAllText(File, System.Text.Encoding.Default)
 
-                sContents = Split(File, "\")
+                sContents = Split(File, IO.Path.DirectorySeparatorChar)
                 Dateiname = sContents(UBound(sContents))
                 Ordnername = Replace(File, Dateiname, "")
                 LiBoChe_DateiListe.Items.Add(Dateiname)
@@ -151,7 +151,7 @@ Fehler:
                 .SelectedPath = La_Zielordner.Text
             End If
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                La_Zielordner.Text = .SelectedPath & "\"
+                La_Zielordner.Text = .SelectedPath & IO.Path.DirectorySeparatorChar
             End If
         End With
 
