@@ -62,7 +62,7 @@ Module Kreisbogen
         f = Y1 - Y
         ' Atan covers only ±90°, so the sign of Y against Y1 folds the result into 0–360°.
         WinkelWeiter = (Atan((d / f))) * (180 / PI)
-        If Y >= Y1 Then
+        If Y > Y1 Then
             If WinkelWeiter < 0 Then WinkelWeiter = 270 + (WinkelWeiter * -1) Else WinkelWeiter = 270 - WinkelWeiter
         Else
             If WinkelWeiter < 0 Then WinkelWeiter = 90 + (WinkelWeiter * -1) Else WinkelWeiter = 90 - WinkelWeiter
@@ -70,7 +70,7 @@ Module Kreisbogen
         g = X3 - X
         h = Y3 - Y
         WinkelRueck = (Atan((g / h))) * (180 / PI)
-        If Y >= Y3 Then
+        If Y > Y3 Then
             If WinkelRueck < 0 Then WinkelRueck = 270 + (WinkelRueck * -1) Else WinkelRueck = 270 - WinkelRueck
         Else
             If WinkelRueck < 0 Then WinkelRueck = 90 + (WinkelRueck * -1) Else WinkelRueck = 90 - WinkelRueck
