@@ -61,15 +61,28 @@ Public Class Mpr2DxfTests
         Assert.NotNull(Form.BuDateiOeffnen.BackgroundImage)
     End Sub
 
+    ''' <summary>Clicks a folder button; its dialog opens on the folder shown and is accepted as it is.</summary>
+    Private Sub OrdnerWaehlen(Knopf As Button)
+        Dim Uhr As New Timer With {.Interval = 200}
+        AddHandler Uhr.Tick, Sub()
+                                 Uhr.Stop()
+                                 Application.OpenForms.Cast(Of Windows.Forms.Form).Last().DialogResult = DialogResult.OK
+                             End Sub
+        Uhr.Start()
+        Form.Show()
+        Knopf.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub Quellordner_ListetNurMprDateien_UndAlleAuswaehlenSchaltetUm()
         For Each Name In {"b.mpr", "a.mpr", "c.mprx"}
             File.WriteAllText(Ordner & Name, "")
         Next
-        Form.Show()
-        Form.La_Dateipfad.Text = Ordner
-        GetType(Form1).GetMethod("DateiListeErstellen", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, Nothing)
+        Form.La_Dateipfad.Text = Ordner.TrimEnd(Path.DirectorySeparatorChar)
+        OrdnerWaehlen(Form.BuDateiOeffnen)
 
+        Assert.Equal(Ordner, Form.La_Dateipfad.Text)
+        Assert.Equal(Ordner, Form.La_Zielordner.Text)
         Assert.Equal({"a.mpr", "b.mpr"}, Form.LiBoChe_DateiListe.Items.Cast(Of String)())
         Assert.False(Form.La_OrdnerWaehlen.Visible)
 
@@ -77,6 +90,14 @@ Public Class Mpr2DxfTests
         Assert.Equal(2, Form.LiBoChe_DateiListe.CheckedItems.Count)
         Form.Bu_AlleAuswaehlen.PerformClick()
         Assert.Equal(0, Form.LiBoChe_DateiListe.CheckedItems.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Zielordner_ZeigtDenGewaehltenOrdner()
+        Form.La_Zielordner.Text = Ordner.TrimEnd(Path.DirectorySeparatorChar)
+        OrdnerWaehlen(Form.Bu_Zielordner)
+
+        Assert.Equal(Ordner, Form.La_Zielordner.Text)
     End Sub
 
     <Fact>
