@@ -147,8 +147,8 @@ Public Class Mpr2DxfTests
     <Fact>
     Public Sub TaschenOhneEckradius_SindVierLinienOhneBogen()
         Form.ChBo_TaschenEckig.Checked = True
-        Dim Tasche = Entitaeten(Konvertieren("Tasche.mpr", "[001" & vbCrLf & "L=""100""" & vbCrLf & "D=""10""" & vbCrLf & "<112 \Tasche\" & vbCrLf &
-            "XA=""50""" & vbCrLf & "YA=""30""" & vbCrLf & "LA=""40""" & vbCrLf & "BR=""20""" & vbCrLf & "RD=""5""" & vbCrLf & "TI=""8""" & vbCrLf & "!")) _
+        Dim Tasche = Entitaeten(Konvertieren("Tasche.mpr", String.Join(vbCrLf, {"[001", "L=""100""", "D=""10""", "<112 \Tasche\",
+            "XA=""50""", "YA=""30""", "LA=""40""", "BR=""20""", "RD=""5""", "TI=""8""", "!"}))) _
             .Where(Function(E) E("8") = "Tasche_Tiefe_8").ToList()
         Form.ChBo_TaschenEckig.Checked = False
 
@@ -165,8 +165,8 @@ Public Class Mpr2DxfTests
     Public Sub Bohrreihe_ZaehltNachLaenge_UndFolgtDemRichtungsvektor()
         ' LA=64 with AB=32 gives Int(64 / 32) + 1 = 3 holes; XR=0, YR=1 points along +Y; without
         ' MI=1 the row starts on XA/YA.
-        Dim Reihe = Entitaeten(Konvertieren("Reihe.mpr", "[001" & vbCrLf & "D=""10""" & vbCrLf & "<102 \BohrVert\" & vbCrLf &
-            "XA=""10""" & vbCrLf & "YA=""10""" & vbCrLf & "DU=""8""" & vbCrLf & "LA=""64""" & vbCrLf & "AB=""32""" & vbCrLf & "XR=""0""" & vbCrLf & "YR=""1""" & vbCrLf & "TI=""3""" & vbCrLf & "!")) _
+        Dim Reihe = Entitaeten(Konvertieren("Reihe.mpr", String.Join(vbCrLf, {"[001", "D=""10""", "<102 \BohrVert\",
+            "XA=""10""", "YA=""10""", "DU=""8""", "LA=""64""", "AB=""32""", "XR=""0""", "YR=""1""", "TI=""3""", "!"}))) _
             .Where(Function(E) E("8") = "VBohren_Tiefe_3").ToList()
 
         Assert.Equal({"10", "42", "74"}, Reihe.Select(Function(E) E("20")))
