@@ -33,7 +33,7 @@ Module Kreisbogen
         Select Case Drehsinn
             Case 0, 3
                 If i >= 0 Then WinkelMitte = (i + e) Else WinkelMitte = 180 - ((i * -1) - e)
-                If Y2 >= Y3 Then
+                If Y2 > Y3 Or (Y2 = Y3 And X2 > X3) Then
                     k = (Cos(WinkelMitte * (PI / 180))) * Radius
                     If k < 0 Then X = X3 - (k * -1) Else X = X3 + k
                     j = (Sin(WinkelMitte * (PI / 180))) * Radius
@@ -46,7 +46,7 @@ Module Kreisbogen
                 End If
             Case 1, 2
                 If i >= 0 Then WinkelMitte = (i + e) Else WinkelMitte = 180 - ((i * -1) - e)
-                If Y3 >= Y1 Then
+                If Y3 > Y1 Or (Y3 = Y1 And X3 > X1) Then
                     k = (Cos(WinkelMitte * (PI / 180))) * Radius
                     If k < 0 Then X = X1 - (k * -1) Else X = X1 + k
                     j = (Sin(WinkelMitte * (PI / 180))) * Radius

@@ -145,6 +145,22 @@ Public Class Mpr2DxfTests
     End Sub
 
     <Fact>
+    Public Sub KonturBogen_MitEndenAufGleicherHoehe_LiegtUmDenMittelpunktAufDerRichtigenSeite()
+        ' Start and end level: the tie in Y is decided by X, so DS=0 from left to right bends around
+        ' a centre below the chord and DS=1 back from right to left is the half circle above it.
+        Dim Boegen = Entitaeten(Konvertieren("Boegen.mpr", String.Join(vbCrLf, {"[001", "L=""200""", "B=""100""", "D=""10""", "]1",
+            "$E0", "KP ", "X=0", "Y=0", "$E1", "KA ", "X=100", "Y=0", "R=60", "DS=0",
+            "$E2", "KA ", "X=@-100", "Y=0", "R=50", "DS=1", "<101 \Kommentar\", "!"}))) _
+            .Where(Function(E) E("8") = "Kontur").ToList()
+        Dim Werte = Function(E As Dictionary(Of String, String)) {"10", "20", "40", "50", "51"}.Select(
+            Function(Code) Math.Round(Double.Parse(E(Code), Globalization.CultureInfo.InvariantCulture), 3))
+
+        Assert.Equal({"ARC", "ARC"}, Boegen.Select(Function(E) E("0")))
+        Assert.Equal(New Double() {50, -33.166, 60, 33.557, 146.443}, Werte(Boegen(0)))
+        Assert.Equal(New Double() {50, 0, 50, 0, 180}, Werte(Boegen(1)))
+    End Sub
+
+    <Fact>
     Public Sub TaschenOhneEckradius_SindVierLinienOhneBogen()
         Form.ChBo_TaschenEckig.Checked = True
         Dim Tasche = Entitaeten(Konvertieren("Tasche.mpr", String.Join(vbCrLf, {"[001", "L=""100""", "D=""10""", "<112 \Tasche\",
