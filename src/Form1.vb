@@ -40,8 +40,8 @@ Public Class Form1
     Private Sub DateiListeErstellen()
         Dim strPaths As ReadOnlyCollection(Of String)
         Dim Dateiname, Ordnername As String
-        ' Any error jumps to the empty label below. The list then stays as far as it got, with no
-        ' message.
+        ' Any error jumps to the label below. The list then stays as far as it got, and a message
+        ' says so.
         On Error GoTo Fehler
 
         La_OrdnerWaehlen.Visible = False
@@ -72,7 +72,7 @@ Public Class Form1
 
         Exit Sub
 Fehler:
-
+        MsgBox("Die Dateiliste ist unvollständig: " & Err.Description, MsgBoxStyle.Critical, "Auswahl")
     End Sub
 
     Private Sub Ordner_bearbeiten()
@@ -80,11 +80,10 @@ Fehler:
         Dim Dateipfad As String = La_Dateipfad.Text
         Dim Anzahl As Integer
         Dim AnteilProz As Double = 0
-        Dim ProzDiv As Integer
+        Dim ProzDiv As Double
         Anzahl = LiBoChe_DateiListe.CheckedItems.Count
-        ' Anzahl is never 0 here because the click handler checks first. The Integer rounds the
-        ' step: 3 files give 33 each, 7 give 14 (98 at the end), 150 give 1, and 200 give 0.5,
-        ' which rounds to 0, so the bar never moves.
+        ' Anzahl is never 0 here because the click handler checks first. The step keeps its
+        ' fraction: 3 files give 33.33 each and 200 give 0.5.
         ProzDiv = 100 / (Anzahl)
 
 
@@ -95,15 +94,16 @@ Fehler:
             LiBo_Export.Items.Clear()
             LiBo_VariablenListe.Items.Clear()
             LiBo_Bearbeitung.Items.Clear()
+            PosZeileY = 80
 
             MprDatei_holen(La_Dateipfad.Text, Dateiname)
             dxf_erzeugen(La_Zielordner.Text, Dateiname)
 
             '--- Fortschrittsbalken ---
             AnteilProz = AnteilProz + ProzDiv
-            ' With small steps the running sum can pass 100 (150 files reach 150), so only values
-            ' up to 100 are written to the bar.
-            If Int(AnteilProz) <= 100 Then ProgressBar1.Value = Int(AnteilProz)
+            ' The running sum is rounded, so the last file fills the bar even where the added
+            ' fractions fall just short of 100; only values up to 100 are written to the bar.
+            If Math.Round(AnteilProz) <= 100 Then ProgressBar1.Value = Math.Round(AnteilProz)
             ' Lets the bar repaint between files.
             Application.DoEvents()
             '--------------------------

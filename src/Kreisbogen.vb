@@ -5,13 +5,13 @@ Module Kreisbogen
         Dim Radius, X1, X2, X3, Y1, Y2, Y3, X, Y, a, b, c, d, e, f, g, h, i, j, k As Double
         Dim RadiusAusgabe, XrStr, YrStr, WinkelstrWeiter, WinkelstrRueck As String
         Dim strarray(6) As String
-        ' Parsing turns every point into a comma before CDbl, so the input is read correctly only
-        ' under a culture that uses a comma as its decimal separator.
-        Radius = CDbl(Replace(Radiusstr, ".", ","))
-        X1 = CDbl(Replace(StartpunktXstr, ".", ","))
-        Y1 = CDbl(Replace(StartpunktYstr, ".", ","))
-        X2 = CDbl(Replace(EndpunktXstr, ".", ","))
-        Y2 = CDbl(Replace(EndpunktYstr, ".", ","))
+        ' Parsing turns every point into the current culture's decimal separator before CDbl, so
+        ' the input is read correctly under any culture.
+        Radius = CDbl(Replace(Radiusstr, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
+        X1 = CDbl(Replace(StartpunktXstr, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
+        Y1 = CDbl(Replace(StartpunktYstr, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
+        X2 = CDbl(Replace(EndpunktXstr, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
+        Y2 = CDbl(Replace(EndpunktYstr, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator))
         ' X3/Y3 take the end point, and X2/Y2 become copies of the start point.
         X3 = X2
         Y3 = Y2

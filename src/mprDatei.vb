@@ -1,9 +1,9 @@
 Imports System.IO
 
 ''' <summary>
-''' Numbers read from the file are parsed after turning the dot into a comma, and written back after
-''' turning the comma into a dot. Both conversions use the current culture, so they assume one whose
-''' decimal separator is a comma. All state between the steps lives in the Form1 lists.
+''' Numbers read from the file are parsed after turning the dot into the current culture's decimal
+''' separator, and written back after turning a comma into a dot, so both work under a culture whose
+''' decimal separator is a comma or a dot. All state between the steps lives in the Form1 lists.
 ''' </summary>
 Module mprDatei
     Public PosZeileY As Double = 80
@@ -119,7 +119,7 @@ Module mprDatei
 
         ' An absent D= entry leaves the text empty, and converting an empty string to Double
         ' throws InvalidCastException.
-        Wert = Replace(VariablenLänge, ".", ",")
+        Wert = Replace(VariablenLänge, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
         ' Math.Round rounds halves to the even neighbour: 18.5 gives 18 and 19.5 gives 20. So
         ' D=18.5 ends up on layer Werkstk_18.
         Wert = Math.Round(Wert)
@@ -340,10 +340,10 @@ Module mprDatei
                 ' start X=100: X=@20 gives 120 and X=@-20 gives 80. Only end values are checked
                 ' for @, but the start value is converted as a number here too.
                 If Left(Konturenteile(3), 1) = "@" Then
-                    Dim Item1 As String = Replace(Konturenteile(1), ".", ",")
+                    Dim Item1 As String = Replace(Konturenteile(1), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     Dim StartWert As Double = Item1
                     Dim Item4 As String = Replace(Konturenteile(3), "@", "")
-                    Item4 = Replace(Item4, ".", ",")
+                    Item4 = Replace(Item4, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     Dim End_X As Double = Item4
                     If End_X < 0 Then
                         End_X = End_X * (-1)
@@ -357,10 +357,10 @@ Module mprDatei
 
 
                 If Left(Konturenteile(4), 1) = "@" Then
-                    Dim Item2 As String = Replace(Konturenteile(2), ".", ",")
+                    Dim Item2 As String = Replace(Konturenteile(2), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     Dim StartWert As Double = Item2
                     Dim Item5 As String = Replace(Konturenteile(4), "@", "")
-                    Item5 = Replace(Item5, ".", ",")
+                    Item5 = Replace(Item5, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     Dim End_Y As Double = Item5
                     If End_Y < 0 Then
                         End_Y = End_Y * (-1)
@@ -529,7 +529,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add(" 20")    'startY
                 ' Note lines go below the drawing at Y = -80, -110, -140 and so on. A text height
                 ' of 20 leaves 10 units between lines. PosZeileY is shared with Bearbeitung_Else
-                ' and nothing in this module resets it, so a further load continues lower down.
+                ' and nothing in this module resets it; Ordner_bearbeiten sets it back for each file.
                 Form1.LiBo_Export.Items.Add("-" & PosZeileY)
                 Form1.LiBo_Export.Items.Add(" 30")    'startZ
                 Form1.LiBo_Export.Items.Add("0.0")
@@ -588,7 +588,7 @@ Module mprDatei
                 XA = item
                 ' start_X and start_Y are used only for rows; the single-hole branch writes the
                 ' XA/YA text.
-                start_X = Replace(XA, ".", ",")
+                start_X = Replace(XA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
 
             End If
 
@@ -597,7 +597,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 YA = item
-                start_Y = Replace(YA, ".", ",")
+                start_Y = Replace(YA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "TI=" Then
@@ -614,7 +614,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 DU = item
-                d = Replace(DU, ".", ",")
+                d = Replace(DU, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "AN=" Then
@@ -630,7 +630,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 LA = item
-                b = Replace(LA, ".", ",")
+                b = Replace(LA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
 
                 Abstand = True
             End If
@@ -640,7 +640,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 AB = item
-                da = Replace(AB, ".", ",")
+                da = Replace(AB, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
             If Left(Bearbeitung, 3) = "WI=" Then
                 part = Split(Bearbeitung, "=")
@@ -679,8 +679,8 @@ Module mprDatei
         ' Whichever of the WI, XR or YR lines comes last decides whether the direction comes from
         ' the vector or from WI.
         If RichtungsVektor = True Then
-            Dim x1 As Double = Replace(XR, ".", ",")
-            Dim y1 As Double = Replace(YR, ".", ",")
+            Dim x1 As Double = Replace(XR, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+            Dim y1 As Double = Replace(YR, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             ' Atan(XR/YR) only covers -90 to 90 degrees. The branches on the sign of YR turn it
             ' into the vector's angle measured from +X, and both inner branches amount to 90 -
             ' Winkel or 270 - Winkel. Examples: XR=1, YR=0 gives 1/0 = +Infinity, Atan 90, result
@@ -702,7 +702,7 @@ Module mprDatei
                 End If
             End If
         Else
-            WinkelDrehachse = Replace(WI, ".", ",")
+            WinkelDrehachse = Replace(WI, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
         End If
 
         ' The row length LA replaces AN: count = Int(LA / |AB|) + 1, so LA=64 with AB=32 gives 3
@@ -858,7 +858,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 XA_String = item
-                XA = Replace(XA_String, ".", ",")
+                XA = Replace(XA_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "YA=" Then
@@ -866,7 +866,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 YA_String = item
-                YA = Replace(YA_String, ".", ",")
+                YA = Replace(YA_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "TI=" Then
@@ -874,7 +874,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 TI_String = item
-                e = Replace(TI_String, ".", ",")
+                e = Replace(TI_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "DU=" Then
@@ -882,7 +882,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 DU_String = item
-                d = Replace(DU_String, ".", ",")
+                d = Replace(DU_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "WI=" Then
@@ -890,7 +890,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 WI_String = item
-                Winkel = Replace(WI_String, ".", ",")
+                Winkel = Replace(WI_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "BM=" Then
@@ -913,7 +913,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 LE_String = item
-                f = Replace(LE_String, ".", ",")
+                f = Replace(LE_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                 Laenge = True
             End If
 
@@ -922,7 +922,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 AB_String = item
-                g = Replace(AB_String, ".", ",")
+                g = Replace(AB_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "MI=" Then
@@ -1184,7 +1184,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 XA = item
-                start_X = Replace(XA, ".", ",")
+                start_X = Replace(XA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "YA=" Then
@@ -1192,7 +1192,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 YA = item
-                start_Y = Replace(YA, ".", ",")
+                start_Y = Replace(YA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "TI=" Then
@@ -1209,7 +1209,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 DU = item
-                d = Replace(DU, ".", ",")
+                d = Replace(DU, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "LA=" Then
@@ -1217,7 +1217,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 LA = item
-                l = Replace(LA, ".", ",")
+                l = Replace(LA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "BR=" Then
@@ -1225,7 +1225,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 BR = item
-                b = Replace(BR, ".", ",")
+                b = Replace(BR, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "WI=" Then
@@ -1233,7 +1233,7 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 WI = item
-                Winkel = Replace(WI, ".", ",")
+                Winkel = Replace(WI, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
         Next
         ' A pocket with equal length and width of twice the corner radius is drawn as a plain

@@ -29,6 +29,7 @@ Public Class Mpr2DxfTests
         For Each Liste In {Form.LiBo_Mpr, Form.LiBo_Konturen, Form.LiBo_Export, Form.LiBo_VariablenListe, Form.LiBo_Bearbeitung}
             Liste.Items.Clear()
         Next
+        PosZeileY = 80
         MprDatei_holen(Ordner, Dateiname)
         dxf_erzeugen(Ordner, Dateiname)
         Return File.ReadAllLines(Ordner & Path.ChangeExtension(Dateiname, ".dxf"), System.Text.Encoding.Default)
@@ -61,12 +62,14 @@ Public Class Mpr2DxfTests
         Assert.NotNull(Form.BuDateiOeffnen.BackgroundImage)
     End Sub
 
-    ''' <summary>Clicks a folder button; its dialog opens on the folder shown and is accepted as it is.</summary>
+    ''' <summary>Clicks a button; its dialog (a folder dialog on the folder shown, or a message) is accepted as it is.</summary>
     Private Sub OrdnerWaehlen(Knopf As Button)
         Dim Uhr As New Timer With {.Interval = 200}
         AddHandler Uhr.Tick, Sub()
+                                 Dim Dialog = Application.OpenForms.Cast(Of Windows.Forms.Form).Last()
+                                 If Dialog Is Form Then Return
                                  Uhr.Stop()
-                                 Application.OpenForms.Cast(Of Windows.Forms.Form).Last().DialogResult = DialogResult.OK
+                                 Dialog.DialogResult = DialogResult.OK
                              End Sub
         Uhr.Start()
         Form.Show()
@@ -142,6 +145,33 @@ Public Class Mpr2DxfTests
 
         Dim Texte = Alle.Where(Function(E) E("0") = "TEXT").Select(Function(E) E("1"))
         Assert.Equal({"Testkommentar", "<139 \Komponente\ --> wurde nicht ausgewertet"}, Texte)
+
+        ' Under a culture with a decimal point the same file (R=50.0, DU=8.5) gives the same drawing.
+        Dim Kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Assert.Equal(Zeilen, Konvertieren("Beispiel.mpr", Beispiel()))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Kultur
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Bearbeiten_SetztDieKommentareJederDateiAnDieselbeStelle()
+        For Each Name In {"a.mpr", "b.mpr"}
+            File.WriteAllText(Ordner & Name, String.Join(vbCrLf, {"[001", "D=""10""", "<101 \Kommentar\", "KM=""Notiz""", "!"}))
+        Next
+        Form.La_Dateipfad.Text = Ordner
+        Form.La_Zielordner.Text = Ordner
+        Form.LiBoChe_DateiListe.Items.Clear()
+        Form.LiBoChe_DateiListe.Items.AddRange({"a.mpr", "b.mpr"})
+        Form.LiBoChe_DateiListe.SetItemChecked(0, True)
+        Form.LiBoChe_DateiListe.SetItemChecked(1, True)
+        ' The message "2 Dateien bearbeitet." is accepted as it is shown.
+        OrdnerWaehlen(Form.Bu_DateiErstellen)
+
+        Dim Text = Function(Name As String) Entitaeten(File.ReadAllLines(Ordner & Name)).Single(Function(E) E("0") = "TEXT")("20")
+        Assert.Equal({"-80", "-80"}, {Text("a.dxf"), Text("b.dxf")})
     End Sub
 
     <Fact>
