@@ -83,14 +83,14 @@ Module mprDatei
     ''' </summary>
     Public Sub Werkstueckmasse_holen()
 
-        Dim VariablenWert As String
-        Dim VariablenLänge As String
-        Dim WerkstückName As String
+        Dim WerkstückBreite As String
+        Dim WerkstückDicke As String
+        Dim WerkstückLänge As String
         Dim VariablenZuweisung() As String
 
-        WerkstückName = ""
-        VariablenWert = ""
-        VariablenLänge = ""
+        WerkstückLänge = ""
+        WerkstückBreite = ""
+        WerkstückDicke = ""
         Dim Wert As Double = 0
         Dim VariablenZeile As String
 
@@ -102,16 +102,16 @@ Module mprDatei
             ' so names such as LA= do not match.
             If Left(VariablenZeile, 2) = "L=" Or Left(VariablenZeile, 2) = "l=" Then
                 VariablenZuweisung = Split(VariablenZeile, "=")
-                WerkstückName = Replace(VariablenZuweisung(1), """", "")
+                WerkstückLänge = Replace(VariablenZuweisung(1), """", "")
             End If
 
             If Left(VariablenZeile, 2) = "B=" Or Left(VariablenZeile, 2) = "b=" Then
                 VariablenZuweisung = Split(VariablenZeile, "=")
-                VariablenWert = Replace(VariablenZuweisung(1), """", "")
+                WerkstückBreite = Replace(VariablenZuweisung(1), """", "")
             End If
             If Left(VariablenZeile, 2) = "D=" Or Left(VariablenZeile, 2) = "d=" Then
                 VariablenZuweisung = Split(VariablenZeile, "=")
-                VariablenLänge = Replace(VariablenZuweisung(1), """", "")
+                WerkstückDicke = Replace(VariablenZuweisung(1), """", "")
             End If
 
 
@@ -119,18 +119,18 @@ Module mprDatei
 
         ' An absent D= entry leaves the text empty, and converting an empty string to Double
         ' throws InvalidCastException.
-        Wert = Replace(VariablenLänge, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+        Wert = Replace(WerkstückDicke, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
         ' Math.Round rounds halves to the even neighbour: 18.5 gives 18 and 19.5 gives 20. So
         ' D=18.5 ends up on layer Werkstk_18.
         Wert = Math.Round(Wert)
-        VariablenLänge = Wert.ToString
-        VariablenLänge = Replace(VariablenLänge, ",", ".")
+        WerkstückDicke = Wert.ToString
+        WerkstückDicke = Replace(WerkstückDicke, ",", ".")
 
         'dxf erzeugen
         Form1.LiBo_Export.Items.Add("  0")
         Form1.LiBo_Export.Items.Add("LINE")
         Form1.LiBo_Export.Items.Add("  8")
-        Form1.LiBo_Export.Items.Add("Werkstk_" & VariablenLänge)
+        Form1.LiBo_Export.Items.Add("Werkstk_" & WerkstückDicke)
         Form1.LiBo_Export.Items.Add(" 10")    'startX
         Form1.LiBo_Export.Items.Add("0.0")
         Form1.LiBo_Export.Items.Add(" 20")    'startY
@@ -139,7 +139,7 @@ Module mprDatei
         Form1.LiBo_Export.Items.Add("0.0")
 
         Form1.LiBo_Export.Items.Add(" 11")    'endeX
-        Form1.LiBo_Export.Items.Add(WerkstückName)
+        Form1.LiBo_Export.Items.Add(WerkstückLänge)
         Form1.LiBo_Export.Items.Add(" 21")    'endeY
         Form1.LiBo_Export.Items.Add("0.0")
         Form1.LiBo_Export.Items.Add(" 31")    'endeZ
@@ -148,18 +148,18 @@ Module mprDatei
         Form1.LiBo_Export.Items.Add("  0")
         Form1.LiBo_Export.Items.Add("LINE")
         Form1.LiBo_Export.Items.Add("  8")
-        Form1.LiBo_Export.Items.Add("Werkstk_" & VariablenLänge)
+        Form1.LiBo_Export.Items.Add("Werkstk_" & WerkstückDicke)
         Form1.LiBo_Export.Items.Add(" 10")    'startX
-        Form1.LiBo_Export.Items.Add(WerkstückName)
+        Form1.LiBo_Export.Items.Add(WerkstückLänge)
         Form1.LiBo_Export.Items.Add(" 20")    'startY
         Form1.LiBo_Export.Items.Add("0.0")
         Form1.LiBo_Export.Items.Add(" 30")    'startZ
         Form1.LiBo_Export.Items.Add("0.0")
 
         Form1.LiBo_Export.Items.Add(" 11")    'endeX
-        Form1.LiBo_Export.Items.Add(WerkstückName)
+        Form1.LiBo_Export.Items.Add(WerkstückLänge)
         Form1.LiBo_Export.Items.Add(" 21")    'endeY
-        Form1.LiBo_Export.Items.Add(VariablenWert)
+        Form1.LiBo_Export.Items.Add(WerkstückBreite)
         Form1.LiBo_Export.Items.Add(" 31")    'endeZ
         Form1.LiBo_Export.Items.Add("0.0")
 
@@ -167,29 +167,29 @@ Module mprDatei
         Form1.LiBo_Export.Items.Add("  0")
         Form1.LiBo_Export.Items.Add("LINE")
         Form1.LiBo_Export.Items.Add("  8")
-        Form1.LiBo_Export.Items.Add("Werkstk_" & VariablenLänge)
+        Form1.LiBo_Export.Items.Add("Werkstk_" & WerkstückDicke)
         Form1.LiBo_Export.Items.Add(" 10")    'startX
-        Form1.LiBo_Export.Items.Add(WerkstückName)
+        Form1.LiBo_Export.Items.Add(WerkstückLänge)
         Form1.LiBo_Export.Items.Add(" 20")    'startY
-        Form1.LiBo_Export.Items.Add(VariablenWert)
+        Form1.LiBo_Export.Items.Add(WerkstückBreite)
         Form1.LiBo_Export.Items.Add(" 30")    'startZ
         Form1.LiBo_Export.Items.Add("0.0")
 
         Form1.LiBo_Export.Items.Add(" 11")    'endeX
         Form1.LiBo_Export.Items.Add("0.0")
         Form1.LiBo_Export.Items.Add(" 21")    'endeY
-        Form1.LiBo_Export.Items.Add(VariablenWert)
+        Form1.LiBo_Export.Items.Add(WerkstückBreite)
         Form1.LiBo_Export.Items.Add(" 31")    'endeZ
         Form1.LiBo_Export.Items.Add("0.0")
 
         Form1.LiBo_Export.Items.Add("  0")
         Form1.LiBo_Export.Items.Add("LINE")
         Form1.LiBo_Export.Items.Add("  8")
-        Form1.LiBo_Export.Items.Add("Werkstk_" & VariablenLänge)
+        Form1.LiBo_Export.Items.Add("Werkstk_" & WerkstückDicke)
         Form1.LiBo_Export.Items.Add(" 10")    'startX
         Form1.LiBo_Export.Items.Add("0.0")
         Form1.LiBo_Export.Items.Add(" 20")    'startY
-        Form1.LiBo_Export.Items.Add(VariablenWert)
+        Form1.LiBo_Export.Items.Add(WerkstückBreite)
         Form1.LiBo_Export.Items.Add(" 30")    'startZ
         Form1.LiBo_Export.Items.Add("0.0")
 
