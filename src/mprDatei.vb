@@ -209,17 +209,14 @@ Module mprDatei
     Public Sub LiBo_Mpr_Konturen_suchen()
 
         Dim part() As String
-        Dim Point() As String
         Dim Kontur As Boolean = False
-        Dim Start As Boolean = False
         Dim mprZeile As String = ""
         ' Konturenteile slots: 0 is the kind, 1/2 the start X/Y, 3/4 the end X/Y, 5 R, 6 DS and 7
         ' the state. State 0 means idle or a point, 1 means collecting a line or arc, 2 means
         ' ready to write. Values stay as the text read, with dot decimals.
         Dim Konturenteile(7) As String
         Dim KonturenArt As String = "0"
-        Dim Startpunkt(6) As String
-        Dim einsString(2) As String
+        Dim Bogenwerte() As String
 
 
         'extract geometry
@@ -340,36 +337,28 @@ Module mprDatei
                 ' start X=100: X=@20 gives 120 and X=@-20 gives 80. Only end values are checked
                 ' for @, but the start value is converted as a number here too.
                 If Left(Konturenteile(3), 1) = "@" Then
-                    Dim Item1 As String = Replace(Konturenteile(1), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
-                    Dim StartWert As Double = Item1
-                    Dim Item4 As String = Replace(Konturenteile(3), "@", "")
-                    Item4 = Replace(Item4, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
-                    Dim End_X As Double = Item4
+                    Dim StartWert As Double = Replace(Konturenteile(1), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    Dim End_X As Double = Replace(Replace(Konturenteile(3), "@", ""), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     If End_X < 0 Then
                         End_X = End_X * (-1)
                         End_X = StartWert - End_X
                     Else
                         End_X = StartWert + End_X
                     End If
-                    Item4 = End_X
-                    Konturenteile(3) = Replace(Item4, ",", ".")
+                    Konturenteile(3) = Replace(End_X, ",", ".")
                 End If
 
 
                 If Left(Konturenteile(4), 1) = "@" Then
-                    Dim Item2 As String = Replace(Konturenteile(2), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
-                    Dim StartWert As Double = Item2
-                    Dim Item5 As String = Replace(Konturenteile(4), "@", "")
-                    Item5 = Replace(Item5, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
-                    Dim End_Y As Double = Item5
+                    Dim StartWert As Double = Replace(Konturenteile(2), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    Dim End_Y As Double = Replace(Replace(Konturenteile(4), "@", ""), ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     If End_Y < 0 Then
                         End_Y = End_Y * (-1)
                         End_Y = StartWert - End_Y
                     Else
                         End_Y = StartWert + End_Y
                     End If
-                    Item5 = End_Y
-                    Konturenteile(4) = Replace(Item5, ",", ".")
+                    Konturenteile(4) = Replace(End_Y, ",", ".")
                 End If
 
                 ''Konturenteile nach dxf schreiben
@@ -404,20 +393,20 @@ Module mprDatei
                     ' In an ARC, groups 10/20 hold the centre, 40 the radius and 50/51 the start
                     ' and end angles in degrees. The returned array is written as index 1 and 2
                     ' for the centre, 0 for the radius, and 3 and 4 for the angles.
-                    einsString = Kreisbogen.Radius_Koordinaten_berechnen(Konturenteile(1), Konturenteile(2), Konturenteile(3), Konturenteile(4), Konturenteile(5), Konturenteile(6))
+                    Bogenwerte = Kreisbogen.Radius_Koordinaten_berechnen(Konturenteile(1), Konturenteile(2), Konturenteile(3), Konturenteile(4), Konturenteile(5), Konturenteile(6))
 
                     Form1.LiBo_Export.Items.Add(" 10")    'startX
-                    Form1.LiBo_Export.Items.Add(einsString(1))
+                    Form1.LiBo_Export.Items.Add(Bogenwerte(1))
                     Form1.LiBo_Export.Items.Add(" 20")    'startY
-                    Form1.LiBo_Export.Items.Add(einsString(2))
+                    Form1.LiBo_Export.Items.Add(Bogenwerte(2))
                     Form1.LiBo_Export.Items.Add(" 30")    'startZ
                     Form1.LiBo_Export.Items.Add("0.0")
                     Form1.LiBo_Export.Items.Add(" 40")    'Radius
-                    Form1.LiBo_Export.Items.Add(einsString(0))
+                    Form1.LiBo_Export.Items.Add(Bogenwerte(0))
                     Form1.LiBo_Export.Items.Add(" 50")    'start
-                    Form1.LiBo_Export.Items.Add(einsString(3))
+                    Form1.LiBo_Export.Items.Add(Bogenwerte(3))
                     Form1.LiBo_Export.Items.Add(" 51")    'end
-                    Form1.LiBo_Export.Items.Add(einsString(4))
+                    Form1.LiBo_Export.Items.Add(Bogenwerte(4))
                 End If
 
                 ' The end of a written element becomes the start of the next one, so consecutive
