@@ -499,7 +499,7 @@ Module mprDatei
 
     Private Sub Bearbeitung_101()
         Dim Bearbeitung As String = ""
-        Dim BearbeitungsArt As String = ""
+        Dim Kommentartext As String = ""
         For i = 0 To Form1.LiBo_Bearbeitung.Items.Count - 1
             Bearbeitung = Form1.LiBo_Bearbeitung.Items.Item(i)
 
@@ -507,7 +507,7 @@ Module mprDatei
                 ' Mid drops the four characters KM=" and the last character. Example KM="Test" (9
                 ' characters) gives Test. A line shorter than 5 characters gives a negative
                 ' length, which Mid rejects with an ArgumentException.
-                BearbeitungsArt = Mid(Bearbeitung, 5, Len(Bearbeitung) - 5)
+                Kommentartext = Mid(Bearbeitung, 5, Len(Bearbeitung) - 5)
 
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("TEXT")
@@ -527,7 +527,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("20.0")
 
                 Form1.LiBo_Export.Items.Add("  1")    'Kommentartext
-                Form1.LiBo_Export.Items.Add(BearbeitungsArt)
+                Form1.LiBo_Export.Items.Add(Kommentartext)
 
                 PosZeileY = PosZeileY + 30
             End If
@@ -1646,13 +1646,13 @@ Module mprDatei
 
     Private Sub Bearbeitung_Else()
         Dim Bearbeitung As String = ""
-        Dim BearbeitungsArt As String = ""
+        Dim Kommentartext As String = ""
         For i = 0 To Form1.LiBo_Bearbeitung.Items.Count - 1
             Bearbeitung = Form1.LiBo_Bearbeitung.Items.Item(i)
 
             If Left(Bearbeitung, 1) = "<" Then
                 ' Only the last < line of the block ends up in the note.
-                BearbeitungsArt = Bearbeitung & " --> wurde nicht ausgewertet"
+                Kommentartext = Bearbeitung & " --> wurde nicht ausgewertet"
             End If
         Next
 
@@ -1671,7 +1671,7 @@ Module mprDatei
         Form1.LiBo_Export.Items.Add("20.0")
 
         Form1.LiBo_Export.Items.Add("  1")    'Kommentartext
-        Form1.LiBo_Export.Items.Add(BearbeitungsArt)
+        Form1.LiBo_Export.Items.Add(Kommentartext)
 
         PosZeileY = PosZeileY + 30
     End Sub
