@@ -558,13 +558,13 @@ Module mprDatei
         Dim da As Double
         Dim d As Double
         Dim c As Integer
-        Dim b As Double
+        Dim l As Double
         Dim Radius As Double
         Dim Winkel As Double
         Dim WinkelDrehachse As Double
         Dim start_X As Double
         Dim start_Y As Double
-        Dim Abstand As Boolean = False
+        Dim Laenge As Boolean = False
         Dim RichtungsVektor As Boolean = False
 
         For i = 0 To Form1.LiBo_Bearbeitung.Items.Count - 1
@@ -619,9 +619,9 @@ Module mprDatei
                 item = part(1)
                 item = Replace(item, """", "")
                 LA = item
-                b = Replace(LA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                l = Replace(LA, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
 
-                Abstand = True
+                Laenge = True
             End If
 
             If Left(Bearbeitung, 3) = "AB=" Then
@@ -696,11 +696,11 @@ Module mprDatei
 
         ' The row length LA replaces AN: count = Int(LA / |AB|) + 1, so LA=64 with AB=32 gives 3
         ' holes. An AB of 0 throws OverflowException when the result is assigned to the Integer.
-        If Abstand = True Then
+        If Laenge = True Then
             If da < 0 Then
-                c = Int(b / (da * (-1))) + 1
+                c = Int(l / (da * (-1))) + 1
             Else
-                c = Int(b / da) + 1
+                c = Int(l / da) + 1
             End If
         End If
         ' The step vector follows the row angle and is scaled by the signed AB. AB=-32 reverses
