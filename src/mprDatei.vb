@@ -828,7 +828,7 @@ Module mprDatei
         Dim WI_String As String = ""
         Dim BM_String As String = ""
         Dim AB_String As String
-        Dim LE_String As String
+        Dim LA_String As String
         Dim AN_String As String
         Dim CYCL As Boolean = False
         Dim MI As Integer
@@ -901,8 +901,8 @@ Module mprDatei
                 part = Split(Bearbeitung, "=")
                 item = part(1)
                 item = Replace(item, """", "")
-                LE_String = item
-                f = Replace(LE_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                LA_String = item
+                f = Replace(LA_String, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                 Laenge = True
             End If
 
