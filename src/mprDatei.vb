@@ -1136,8 +1136,8 @@ Module mprDatei
         Dim Bearbeitung As String = ""
         Dim XA As String = ""
         Dim YA As String = ""
-        Dim DU As String = ""
-        Dim d As Double
+        Dim RD As String = ""
+        Dim r As Double
         Dim LA As String
         Dim l As Double
         Dim BR As String = ""
@@ -1151,11 +1151,11 @@ Module mprDatei
         Dim Winkel As Double
         Dim WinkelTasche As Double
         Dim WinkelWi As Double
-        Dim Do_HypostheneTasche As Double
+        Dim StreckeTasche As Double
         Dim WinkelTaAchse As Double
-        Dim WinkelTaBchse As Double
+        Dim StreckeTaAchse As Double
         Dim WinkelTaCAchse As Double
-        Dim WinkelTaCchse As Double
+        Dim StreckeTaCAchse As Double
         Dim Slot As Boolean = False
         Dim TaAx, TaAy, TaBx, TaBy, TaCx, TaCy, TaDx, TaDy As Double
         Dim TaAAx, TaAAy, TaAAx1, TaAAy1, TaAAx3, TaAAy3, TaAAx4, TaAAy4 As Double
@@ -1197,8 +1197,8 @@ Module mprDatei
                 part = Split(Bearbeitung, "=")
                 item = part(1)
                 item = Replace(item, """", "")
-                DU = item
-                d = Replace(DU, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                RD = item
+                r = Replace(RD, ".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             End If
 
             If Left(Bearbeitung, 3) = "LA=" Then
@@ -1228,40 +1228,40 @@ Module mprDatei
         ' A pocket with equal length and width of twice the corner radius is drawn as a plain
         ' circle. So is one that has a radius but no length and width. Example LA=20, BR=20, RD=10
         ' gives a circle of radius 10. The comparison is exact on Double values.
-        If l = b And l = d * 2 Then Slot = True
-        If l = 0 And b = 0 And d > 0 Then Slot = True
+        If l = b And l = r * 2 Then Slot = True
+        If l = 0 And b = 0 And r > 0 Then Slot = True
         If Slot = False Then
-            If d > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
+            If r > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
                 ' The three angle and length pairs place the points (LA/2, BR/2-RD), (LA/2-RD,
                 ' BR/2) and (LA/2-RD, BR/2-RD) in the top right quadrant. The block below mirrors
                 ' them into all four quadrants by using 180 minus, 180 plus and 360 minus the same
                 ' angles.
-                WinkelTasche = Math.Atan(((b / 2 - d) / (l / 2))) * (180 / Math.PI)
-                Do_HypostheneTasche = Math.Sqrt((l / 2) * (l / 2) + (b / 2 - d) * (b / 2 - d))
-                WinkelTaAchse = Math.Atan(b / 2 / (l / 2 - d)) * (180 / Math.PI)
-                WinkelTaBchse = Math.Sqrt((l / 2 - d) * (l / 2 - d) + (b / 2) * (b / 2))
-                WinkelTaCAchse = Math.Atan(((b / 2 - d) / (l / 2 - d))) * (180 / Math.PI)
-                WinkelTaCchse = Math.Sqrt((l / 2 - d) * (l / 2 - d) + (b / 2 - d) * (b / 2 - d))
+                WinkelTasche = Math.Atan(((b / 2 - r) / (l / 2))) * (180 / Math.PI)
+                StreckeTasche = Math.Sqrt((l / 2) * (l / 2) + (b / 2 - r) * (b / 2 - r))
+                WinkelTaAchse = Math.Atan(b / 2 / (l / 2 - r)) * (180 / Math.PI)
+                StreckeTaAchse = Math.Sqrt((l / 2 - r) * (l / 2 - r) + (b / 2) * (b / 2))
+                WinkelTaCAchse = Math.Atan(((b / 2 - r) / (l / 2 - r))) * (180 / Math.PI)
+                StreckeTaCAchse = Math.Sqrt((l / 2 - r) * (l / 2 - r) + (b / 2 - r) * (b / 2 - r))
             Else
                 ' Sharp corners lie at plus and minus WinkelTasche about the axis, at half the
                 ' diagonal from the centre. Example LA=100, BR=50, WI=0, centre (0,0):
                 ' WinkelTasche is 26.57 degrees and the half diagonal is 55.90. That gives A
                 ' (50,25), B (-50,25), C (-50,-25), D (50,-25).
                 WinkelTasche = Math.Atan(((b / 2) / (l / 2))) * (180 / Math.PI)
-                Do_HypostheneTasche = Math.Sqrt((l / 2) * (l / 2) + (b / 2) * (b / 2))
+                StreckeTasche = Math.Sqrt((l / 2) * (l / 2) + (b / 2) * (b / 2))
             End If
             WinkelWi = WinkelTasche + Winkel
-            TaAx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche  'A
-            TaAy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+            TaAx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche  'A
+            TaAy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
             WinkelWi = 180 - WinkelTasche + Winkel
-            TaBx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche  'B
-            TaBy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+            TaBx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche  'B
+            TaBy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
             WinkelWi = 180 + WinkelTasche + Winkel
-            TaCx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche  'C
-            TaCy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+            TaCx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche  'C
+            TaCy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
             WinkelWi = 360 - WinkelTasche + Winkel
-            TaDx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche  'D
-            TaDy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+            TaDx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche  'D
+            TaDy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
 
             ' With rounded corners each corner gives three points in the pocket's own frame
             ' (centre XA/YA, turned by WI): the end of the side edge, the start of the top or
@@ -1269,55 +1269,55 @@ Module mprDatei
             ' RD=10, WI=0, centre (0,0): TaA (50,15), TaAA (40,25), TaAA1 (40,15), TaB (-40,25),
             ' TaAA3 (-50,15), TaAA4 (-40,15), TaC (-50,-15), TaAA11 (-40,-25), TaAA12 (-40,-15),
             ' TaD (40,-25), TaAA14 (50,-15), TaAA15 (40,-15).
-            If d > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
+            If r > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
 
                 WinkelWi = WinkelTasche + Winkel
-                TaAx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
-                TaAy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+                TaAx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche
+                TaAy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
 
                 WinkelWi = WinkelTaAchse + Winkel
-                TaAAx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
-                TaAAy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
+                TaAAx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
+                TaAAy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
 
                 WinkelWi = WinkelTaCAchse + Winkel
-                TaAAx1 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
-                TaAAy1 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
+                TaAAx1 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
+                TaAAy1 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
 
                 WinkelWi = 180 - WinkelTaAchse + Winkel
-                TaBx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
-                TaBy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
+                TaBx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
+                TaBy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
 
                 WinkelWi = 180 - WinkelTasche + Winkel
-                TaAAx3 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
-                TaAAy3 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+                TaAAx3 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche
+                TaAAy3 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
 
                 WinkelWi = 180 - WinkelTaCAchse + Winkel
-                TaAAx4 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
-                TaAAy4 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
+                TaAAx4 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
+                TaAAy4 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
 
                 WinkelWi = 180 + WinkelTasche + Winkel
-                TaCx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
-                TaCy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+                TaCx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche
+                TaCy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
 
                 WinkelWi = 180 + WinkelTaAchse + Winkel
-                TaAAx11 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
-                TaAAy11 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
+                TaAAx11 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
+                TaAAy11 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
 
                 WinkelWi = 180 + WinkelTaCAchse + Winkel
-                TaAAx12 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
-                TaAAy12 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
+                TaAAx12 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
+                TaAAy12 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
 
                 WinkelWi = 360 - WinkelTaAchse + Winkel
-                TaDx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
-                TaDy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaBchse
+                TaDx = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
+                TaDy = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaAchse
 
                 WinkelWi = 360 - WinkelTasche + Winkel
-                TaAAx14 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
-                TaAAy14 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * Do_HypostheneTasche
+                TaAAx14 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTasche
+                TaAAy14 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTasche
 
                 WinkelWi = 360 - WinkelTaCAchse + Winkel
-                TaAAx15 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
-                TaAAy15 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * WinkelTaCchse
+                TaAAx15 = start_X + Math.Cos(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
+                TaAAy15 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
             End If
 
             Findung = Replace(TaAx.ToString, ",", ".")
@@ -1347,7 +1347,7 @@ Module mprDatei
 
 
             '' Bogen
-            If d > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
+            If r > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
                 ' Each rounded corner is written as a quarter ARC around its inset centre,
                 ' followed by the straight edge to the next corner. The order runs
                 ' counterclockwise: top right arc and top edge, top left arc and left edge, bottom
@@ -1366,7 +1366,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
-                Form1.LiBo_Export.Items.Add(DU)
+                Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 0 + Winkel
                 part1 = Replace(WinkelWi.ToString, ",", ".")
@@ -1414,7 +1414,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("0.0")
 
             End If
-            If d > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
+            If r > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("ARC")
                 Form1.LiBo_Export.Items.Add("  8")
@@ -1426,7 +1426,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
-                Form1.LiBo_Export.Items.Add(DU)
+                Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 90 + Winkel
                 part1 = Replace(WinkelWi.ToString, ",", ".")
@@ -1472,7 +1472,7 @@ Module mprDatei
 
 
             End If
-            If d > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
+            If r > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("ARC")
                 Form1.LiBo_Export.Items.Add("  8")
@@ -1484,7 +1484,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
-                Form1.LiBo_Export.Items.Add(DU)
+                Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 180 + Winkel
                 part1 = Replace(WinkelWi.ToString, ",", ".")
@@ -1529,7 +1529,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("0.0")
 
             End If
-            If d > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
+            If r > 0 And Form1.ChBo_TaschenEckig.Checked = False Then
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("ARC")
                 Form1.LiBo_Export.Items.Add("  8")
@@ -1541,7 +1541,7 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
-                Form1.LiBo_Export.Items.Add(DU)
+                Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 270 + Winkel
                 part1 = Replace(WinkelWi.ToString, ",", ".")
@@ -1600,7 +1600,7 @@ Module mprDatei
             Form1.LiBo_Export.Items.Add(" 30")  'Z
             Form1.LiBo_Export.Items.Add("0.0")
             Form1.LiBo_Export.Items.Add(" 40")  'Radius
-            Form1.LiBo_Export.Items.Add(DU)
+            Form1.LiBo_Export.Items.Add(RD)
 
         End If
     End Sub
