@@ -1160,10 +1160,10 @@ Module mprDatei
         Dim TaAx, TaAy, TaBx, TaBy, TaCx, TaCy, TaDx, TaDy As Double
         Dim TaAAx, TaAAy, TaAAx1, TaAAy1, TaAAx3, TaAAy3, TaAAx4, TaAAy4 As Double
         Dim TaAAx11, TaAAy11, TaAAx12, TaAAy12, TaAAx14, TaAAy14, TaAAx15, TaAAy15 As Double
-        Dim Findung, Findung1, Findung2, Findung3, Findung4, Findung5, Findung6, Findung7 As String
-        Dim Findung8, Findung9, Findung10, Findung11, Findung12, Findung13, Findung14, Findung15 As String
-        Dim Findung16, Findung17, Findung18, Findung19, Findung20, Findung21, Findung22, Findung23 As String
-        Dim part1 As String
+        Dim TaAx_String, TaAy_String, TaAAx_String, TaAAy_String, TaAAx1_String, TaAAy1_String, TaBx_String, TaBy_String As String
+        Dim TaAAx3_String, TaAAy3_String, TaAAx4_String, TaAAy4_String, TaCx_String, TaCy_String, TaAAx11_String, TaAAy11_String As String
+        Dim TaAAx12_String, TaAAy12_String, TaDx_String, TaDy_String, TaAAx14_String, TaAAy14_String, TaAAx15_String, TaAAy15_String As String
+        Dim WinkelWi_String As String
 
         For i = 0 To Form1.LiBo_Bearbeitung.Items.Count - 1
             Bearbeitung = Form1.LiBo_Bearbeitung.Items.Item(i)
@@ -1320,30 +1320,30 @@ Module mprDatei
                 TaAAy15 = start_Y + Math.Sin(WinkelWi * (Math.PI / 180)) * StreckeTaCAchse
             End If
 
-            Findung = Replace(TaAx.ToString, ",", ".")
-            Findung1 = Replace(TaAy.ToString, ",", ".")
-            Findung2 = Replace(TaAAx.ToString, ",", ".")
-            Findung3 = Replace(TaAAy.ToString, ",", ".")
-            Findung4 = Replace(TaAAx1.ToString, ",", ".")
-            Findung5 = Replace(TaAAy1.ToString, ",", ".")
-            Findung6 = Replace(TaBx.ToString, ",", ".")
-            Findung7 = Replace(TaBy.ToString, ",", ".")
-            Findung8 = Replace(TaAAx3.ToString, ",", ".")
-            Findung9 = Replace(TaAAy3.ToString, ",", ".")
-            Findung10 = Replace(TaAAx4.ToString, ",", ".")
-            Findung11 = Replace(TaAAy4.ToString, ",", ".")
-            Findung12 = Replace(TaCx.ToString, ",", ".")
-            Findung13 = Replace(TaCy.ToString, ",", ".")
-            Findung14 = Replace(TaAAx11.ToString, ",", ".")
-            Findung15 = Replace(TaAAy11.ToString, ",", ".")
-            Findung16 = Replace(TaAAx12.ToString, ",", ".")
-            Findung17 = Replace(TaAAy12.ToString, ",", ".")
-            Findung18 = Replace(TaDx.ToString, ",", ".")
-            Findung19 = Replace(TaDy.ToString, ",", ".")
-            Findung20 = Replace(TaAAx14.ToString, ",", ".")
-            Findung21 = Replace(TaAAy14.ToString, ",", ".")
-            Findung22 = Replace(TaAAx15.ToString, ",", ".")
-            Findung23 = Replace(TaAAy15.ToString, ",", ".")
+            TaAx_String = Replace(TaAx.ToString, ",", ".")
+            TaAy_String = Replace(TaAy.ToString, ",", ".")
+            TaAAx_String = Replace(TaAAx.ToString, ",", ".")
+            TaAAy_String = Replace(TaAAy.ToString, ",", ".")
+            TaAAx1_String = Replace(TaAAx1.ToString, ",", ".")
+            TaAAy1_String = Replace(TaAAy1.ToString, ",", ".")
+            TaBx_String = Replace(TaBx.ToString, ",", ".")
+            TaBy_String = Replace(TaBy.ToString, ",", ".")
+            TaAAx3_String = Replace(TaAAx3.ToString, ",", ".")
+            TaAAy3_String = Replace(TaAAy3.ToString, ",", ".")
+            TaAAx4_String = Replace(TaAAx4.ToString, ",", ".")
+            TaAAy4_String = Replace(TaAAy4.ToString, ",", ".")
+            TaCx_String = Replace(TaCx.ToString, ",", ".")
+            TaCy_String = Replace(TaCy.ToString, ",", ".")
+            TaAAx11_String = Replace(TaAAx11.ToString, ",", ".")
+            TaAAy11_String = Replace(TaAAy11.ToString, ",", ".")
+            TaAAx12_String = Replace(TaAAx12.ToString, ",", ".")
+            TaAAy12_String = Replace(TaAAy12.ToString, ",", ".")
+            TaDx_String = Replace(TaDx.ToString, ",", ".")
+            TaDy_String = Replace(TaDy.ToString, ",", ".")
+            TaAAx14_String = Replace(TaAAx14.ToString, ",", ".")
+            TaAAy14_String = Replace(TaAAy14.ToString, ",", ".")
+            TaAAx15_String = Replace(TaAAx15.ToString, ",", ".")
+            TaAAy15_String = Replace(TaAAy15.ToString, ",", ".")
 
 
             '' Bogen
@@ -1360,21 +1360,21 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
 
                 Form1.LiBo_Export.Items.Add(" 10")    'X - Mitte
-                Form1.LiBo_Export.Items.Add(Findung4)
+                Form1.LiBo_Export.Items.Add(TaAAx1_String)
                 Form1.LiBo_Export.Items.Add(" 20")    'Y -Mitte
-                Form1.LiBo_Export.Items.Add(Findung5)
+                Form1.LiBo_Export.Items.Add(TaAAy1_String)
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
                 Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 0 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
                 Form1.LiBo_Export.Items.Add(" 51")    'End_Winkel
                 WinkelWi = 90 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
 
 
                 Form1.LiBo_Export.Items.Add("  0")
@@ -1382,15 +1382,15 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung2)
+                Form1.LiBo_Export.Items.Add(TaAAx_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung3)
+                Form1.LiBo_Export.Items.Add(TaAAy_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung6)
+                Form1.LiBo_Export.Items.Add(TaBx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung7)
+                Form1.LiBo_Export.Items.Add(TaBy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
             Else
@@ -1401,15 +1401,15 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung)
+                Form1.LiBo_Export.Items.Add(TaAx_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung1)
+                Form1.LiBo_Export.Items.Add(TaAy_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung6)
+                Form1.LiBo_Export.Items.Add(TaBx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung7)
+                Form1.LiBo_Export.Items.Add(TaBy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
 
@@ -1420,36 +1420,36 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")    'X - Mitte
-                Form1.LiBo_Export.Items.Add(Findung10)
+                Form1.LiBo_Export.Items.Add(TaAAx4_String)
                 Form1.LiBo_Export.Items.Add(" 20")    'Y -Mitte
-                Form1.LiBo_Export.Items.Add(Findung11)
+                Form1.LiBo_Export.Items.Add(TaAAy4_String)
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
                 Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 90 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
                 Form1.LiBo_Export.Items.Add(" 51")    'End_Winkel
                 WinkelWi = 180 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
 
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("LINE")
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung8)
+                Form1.LiBo_Export.Items.Add(TaAAx3_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung9)
+                Form1.LiBo_Export.Items.Add(TaAAy3_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung12)
+                Form1.LiBo_Export.Items.Add(TaCx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung13)
+                Form1.LiBo_Export.Items.Add(TaCy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
             Else
@@ -1458,15 +1458,15 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung6)
+                Form1.LiBo_Export.Items.Add(TaBx_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung7)
+                Form1.LiBo_Export.Items.Add(TaBy_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung12)
+                Form1.LiBo_Export.Items.Add(TaCx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung13)
+                Form1.LiBo_Export.Items.Add(TaCy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
 
@@ -1478,36 +1478,36 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")    'X - Mitte
-                Form1.LiBo_Export.Items.Add(Findung16)
+                Form1.LiBo_Export.Items.Add(TaAAx12_String)
                 Form1.LiBo_Export.Items.Add(" 20")    'Y -Mitte
-                Form1.LiBo_Export.Items.Add(Findung17)
+                Form1.LiBo_Export.Items.Add(TaAAy12_String)
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
                 Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 180 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
                 Form1.LiBo_Export.Items.Add(" 51")    'End_Winkel
                 WinkelWi = 270 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
 
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("LINE")
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung14)
+                Form1.LiBo_Export.Items.Add(TaAAx11_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung15)
+                Form1.LiBo_Export.Items.Add(TaAAy11_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung18)
+                Form1.LiBo_Export.Items.Add(TaDx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung19)
+                Form1.LiBo_Export.Items.Add(TaDy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
             Else
@@ -1516,15 +1516,15 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung12)
+                Form1.LiBo_Export.Items.Add(TaCx_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung13)
+                Form1.LiBo_Export.Items.Add(TaCy_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung18)
+                Form1.LiBo_Export.Items.Add(TaDx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung19)
+                Form1.LiBo_Export.Items.Add(TaDy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
 
@@ -1535,36 +1535,36 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")    'X - Mitte
-                Form1.LiBo_Export.Items.Add(Findung22)
+                Form1.LiBo_Export.Items.Add(TaAAx15_String)
                 Form1.LiBo_Export.Items.Add(" 20")    'Y -Mitte
-                Form1.LiBo_Export.Items.Add(Findung23)
+                Form1.LiBo_Export.Items.Add(TaAAy15_String)
                 Form1.LiBo_Export.Items.Add(" 30")    'Z - Mitte
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 40")    'Radius
                 Form1.LiBo_Export.Items.Add(RD)
                 Form1.LiBo_Export.Items.Add(" 50")    'Start_Winkel
                 WinkelWi = 270 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
                 Form1.LiBo_Export.Items.Add(" 51")    'End_Winkel
                 WinkelWi = 0 + Winkel
-                part1 = Replace(WinkelWi.ToString, ",", ".")
-                Form1.LiBo_Export.Items.Add(part1)
+                WinkelWi_String = Replace(WinkelWi.ToString, ",", ".")
+                Form1.LiBo_Export.Items.Add(WinkelWi_String)
 
                 Form1.LiBo_Export.Items.Add("  0")
                 Form1.LiBo_Export.Items.Add("LINE")
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung20)
+                Form1.LiBo_Export.Items.Add(TaAAx14_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung21)
+                Form1.LiBo_Export.Items.Add(TaAAy14_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung)
+                Form1.LiBo_Export.Items.Add(TaAx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung1)
+                Form1.LiBo_Export.Items.Add(TaAy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
             Else
@@ -1573,15 +1573,15 @@ Module mprDatei
                 Form1.LiBo_Export.Items.Add("  8")
                 Form1.LiBo_Export.Items.Add("Tasche_Tiefe_" & TI)
                 Form1.LiBo_Export.Items.Add(" 10")  'X
-                Form1.LiBo_Export.Items.Add(Findung18)
+                Form1.LiBo_Export.Items.Add(TaDx_String)
                 Form1.LiBo_Export.Items.Add(" 20")  'Y
-                Form1.LiBo_Export.Items.Add(Findung19)
+                Form1.LiBo_Export.Items.Add(TaDy_String)
                 Form1.LiBo_Export.Items.Add(" 30")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
                 Form1.LiBo_Export.Items.Add(" 11")  'X
-                Form1.LiBo_Export.Items.Add(Findung)
+                Form1.LiBo_Export.Items.Add(TaAx_String)
                 Form1.LiBo_Export.Items.Add(" 21")  'Y
-                Form1.LiBo_Export.Items.Add(Findung1)
+                Form1.LiBo_Export.Items.Add(TaAy_String)
                 Form1.LiBo_Export.Items.Add(" 31")  'Z
                 Form1.LiBo_Export.Items.Add("0.0")
 
