@@ -39,7 +39,7 @@ Public Class Form1
 
     Private Sub DateiListeErstellen()
         Dim strPaths As ReadOnlyCollection(Of String)
-        Dim Dateiname, Ordnername As String
+        Dim Dateiname As String
         ' Any error jumps to the label below. The list then stays as far as it got, and a message
         ' says so.
         On Error GoTo Fehler
@@ -57,7 +57,6 @@ Public Class Form1
 
                 sContents = Split(File, IO.Path.DirectorySeparatorChar)
                 Dateiname = sContents(UBound(sContents))
-                Ordnername = Replace(File, Dateiname, "")
                 LiBoChe_DateiListe.Items.Add(Dateiname)
             Next
 
@@ -77,7 +76,6 @@ Fehler:
 
     Private Sub Ordner_bearbeiten()
         Dim Dateiname As String
-        Dim Dateipfad As String = La_Dateipfad.Text
         Dim Anzahl As Integer
         Dim AnteilProz As Double = 0
         Dim ProzDiv As Double
@@ -110,7 +108,7 @@ Fehler:
 
         Next Dateiname
 
-        MsgBox(Anzahl & " Dateien bearbeitet.", 64, "Auswahl")
+        MsgBox(Anzahl & " Dateien bearbeitet.", MsgBoxStyle.Information, "Auswahl")
         ProgressBar1.Value = 0
         Application.DoEvents()
     End Sub
