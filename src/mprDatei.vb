@@ -677,7 +677,7 @@ Module mprDatei
             ' NaN, and every position of a row becomes NaN.
             Dim Radiant As Double = Math.Atan(x1 / y1)
             Winkel = Radiant * (180 / Math.PI)
-            If y1 < 0 Then 'verzweigung
+            If y1 < 0 Then
                 If Winkel < 0 Then
                     WinkelDrehachse = 270 + (Winkel * (-1))
                 Else
@@ -948,7 +948,7 @@ Module mprDatei
         ' the other coordinate.
         If BM_String = "C" Or BM_String = "YP" Or BM_String = "XM" Then
             abstand_X = Math.Cos((Winkel - 90) * (Math.PI / 180)) * g
-            abstand_Y = Math.Sin((Winkel - 90) * (Math.PI / 180)) * g 'verzweigung
+            abstand_Y = Math.Sin((Winkel - 90) * (Math.PI / 180)) * g
         Else
             abstand_X = Math.Cos((Winkel + 90) * (Math.PI / 180)) * g
             abstand_Y = Math.Sin((Winkel + 90) * (Math.PI / 180)) * g
