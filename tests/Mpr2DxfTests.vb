@@ -63,7 +63,7 @@ Public Class Mpr2DxfTests
     End Sub
 
     ''' <summary>Clicks a button; its dialog (a folder dialog on the folder shown, or a message) is accepted as it is.</summary>
-    Private Sub OrdnerWaehlen(Knopf As Button)
+    Private Sub KlickenUndAnnehmen(Knopf As Button)
         Dim Uhr As New Timer With {.Interval = 200}
         AddHandler Uhr.Tick, Sub()
                                  Dim Dialog = Application.OpenForms.Cast(Of Windows.Forms.Form).Last()
@@ -82,7 +82,7 @@ Public Class Mpr2DxfTests
             File.WriteAllText(Ordner & Name, "")
         Next
         Form.La_Dateipfad.Text = Ordner.TrimEnd(Path.DirectorySeparatorChar)
-        OrdnerWaehlen(Form.BuDateiOeffnen)
+        KlickenUndAnnehmen(Form.BuDateiOeffnen)
 
         Assert.Equal(Ordner, Form.La_Dateipfad.Text)
         Assert.Equal(Ordner, Form.La_Zielordner.Text)
@@ -98,7 +98,7 @@ Public Class Mpr2DxfTests
     <Fact>
     Public Sub Zielordner_ZeigtDenGewaehltenOrdner()
         Form.La_Zielordner.Text = Ordner.TrimEnd(Path.DirectorySeparatorChar)
-        OrdnerWaehlen(Form.Bu_Zielordner)
+        KlickenUndAnnehmen(Form.Bu_Zielordner)
 
         Assert.Equal(Ordner, Form.La_Zielordner.Text)
     End Sub
@@ -168,7 +168,7 @@ Public Class Mpr2DxfTests
         Form.LiBoChe_DateiListe.SetItemChecked(0, True)
         Form.LiBoChe_DateiListe.SetItemChecked(1, True)
         ' The message "2 Dateien bearbeitet." is accepted as it is shown.
-        OrdnerWaehlen(Form.Bu_DateiErstellen)
+        KlickenUndAnnehmen(Form.Bu_DateiErstellen)
 
         Dim Text = Function(Name As String) Entitaeten(File.ReadAllLines(Ordner & Name)).Single(Function(E) E("0") = "TEXT")("20")
         Assert.Equal({"-80", "-80"}, {Text("a.dxf"), Text("b.dxf")})
